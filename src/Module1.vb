@@ -10,7 +10,7 @@ Module Module1
     Public modPathImag As String = Mid$(CurDir(), 1, 2) & "\ContosoDocs\Imag"
     Public modPathPdf As String = Mid$(CurDir(), 1, 2) & "\ContosoDocs\Pdf"
     Public modPathPps As String = Mid$(CurDir(), 1, 2) & "\ContosoDocs\Pps"
-    Public modPathLics As String = Mid$(CurDir(), 1, 2) & "\ContosoLics"
+    Public modPathLics As String = Mid$(CurDir(), 1, 2) & "\VexaliaLics"
 
     Public modSvrSql As String
     Public modNomSvrSql As String
