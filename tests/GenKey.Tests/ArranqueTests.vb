@@ -11,23 +11,13 @@ Public Class ArranqueTests
         modLogoChico = modPathImag & "\" & "Vexalia1x.png"
         Dim strTextos As String = Nothing
         Dim imgLogo As Image = Nothing
-        Dim objReloj As New Timer With {.Interval = 100}
-        AddHandler objReloj.Tick,
-            Sub()
-                For Each objForma As Form In Application.OpenForms
-                    If TypeOf objForma Is frmKey_Informacion Then
-                        Dim frmInfo As frmKey_Informacion = CType(objForma, frmKey_Informacion)
-                        strTextos = String.Join("/", frmInfo.Label1.Text, frmInfo.Label2.Text, frmInfo.Label3.Text, frmInfo.Label4.Text, frmInfo.Label5.Text, frmInfo.Label6.Text)
-                        imgLogo = frmInfo.PicLogo.Image
-                        objReloj.Stop()
-                        frmInfo.Close()
-                        Exit For
-                    End If
-                Next
-            End Sub
-        objReloj.Start()
 
-        PulsarBoton(New Form1(), 1)
+        PulsarBoton(New Form1(), 1,
+            Sub(frmDialogo)
+                Dim frmInfo As frmKey_Informacion = CType(frmDialogo, frmKey_Informacion)
+                strTextos = String.Join("/", frmInfo.Label1.Text, frmInfo.Label2.Text, frmInfo.Label3.Text, frmInfo.Label4.Text, frmInfo.Label5.Text, frmInfo.Label6.Text)
+                imgLogo = frmInfo.PicLogo.Image
+            End Sub)
 
         Assert.Equal("SISTEMA MULTIEMPRESAS/Este proceso, lee las licencias SSnnnnnn.key, /autorizadas por Contoso, y las dá de alta en la /base de datos de Seguridad./Este proceso debe ejecutarse, cada vez que se /agreguen mas empresas.", strTextos)
         Assert.Equal(New Size(20, 10), imgLogo.Size)

@@ -28,9 +28,27 @@ Module Ayuda
         Return GetType(Form1).GetMethod(strMetodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objForma, objArgs)
     End Function
 
-    Sub PulsarBoton(ByVal objForma As Form1, ByVal intBoton As Integer)
-        Invocar(objForma, "tbaPrincipal_ButtonClick", objForma.tbaPrincipal, New ToolBarButtonClickEventArgs(objForma.tbaPrincipal.Buttons(intBoton)))
-    End Sub
+    ' Presses a toolbar button through Form1's handler. Each dialog that opens meanwhile is handed
+    ' to alVer, then closed, and its title is returned.
+    Function PulsarBoton(ByVal objForma As Form1, ByVal intBoton As Integer, Optional ByVal alVer As Action(Of Form) = Nothing) As List(Of String)
+        Dim lstTitulos As New List(Of String)
+        Using objReloj As New Timer With {.Interval = 100}
+            AddHandler objReloj.Tick,
+                Sub()
+                    For Each frmDialogo As Form In Application.OpenForms
+                        If frmDialogo.Modal Then
+                            lstTitulos.Add(frmDialogo.Text)
+                            If alVer IsNot Nothing Then alVer(frmDialogo)
+                            frmDialogo.Close()
+                            Exit For
+                        End If
+                    Next
+                End Sub
+            objReloj.Start()
+            Invocar(objForma, "tbaPrincipal_ButtonClick", objForma.tbaPrincipal, New ToolBarButtonClickEventArgs(objForma.tbaPrincipal.Buttons(intBoton)))
+        End Using
+        Return lstTitulos
+    End Function
 
     ' Rows of SegLicencias as "key|name", read back from the SQL Server stand-in.
     Function LeerSegLicencias() As List(Of String)
