@@ -15,8 +15,8 @@ Public Class ProcesoTests
         modCnx = eNumNivelConexion.enLocal
     End Sub
 
-    ' Lays the key files in a new licence folder, presses Start on a new Form1, and gives the form
-    ' and the titles of the dialogs that it showed.
+    ' Lays the key files in a new licence folder, presses Start on a new Form1 and gives the form;
+    ' lstDialogos keeps the titles of the dialogs that Start showed.
     Private Function Iniciar(ByVal strCarpeta As String, ParamArray strLlaves() As String) As Form1
         If Directory.Exists(strCarpeta) Then Directory.Delete(strCarpeta, True)
         Directory.CreateDirectory(strCarpeta)
