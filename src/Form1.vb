@@ -85,8 +85,8 @@ Public Class Form1
         strSqlServer = Mid(CurDir(), 1, 2) & "\VexaliaDocs\SqlServer.txt"
         If System.IO.File.Exists(strSqlServer) Then
             FileOpen(1, strSqlServer, OpenMode.Input)
-            strLinea = LineInput(1)
             Try
+                strLinea = LineInput(1)
                 mSvr = strLinea.Trim
             Catch ex As Exception
                 mSvr = ""
