@@ -219,7 +219,7 @@ Public Class Form1
 
         Try
             strLicencia = strPathLicSierraLics & "\SS*" & ".key"
-            strLic = CStr(Dir(strLicencia))
+            strLic = Dir(strLicencia)
             ' A well-formed key name is "SS" plus six characters plus ".key", 12 characters in
             ' all, e.g. "SS000123.key". Any other length is deleted, and failures to delete are
             ' ignored.
@@ -274,13 +274,13 @@ Public Class Form1
         Leer_LicenciaSS()
 
         If bolError Then
-            MessageBox.Show("La licencia " & strLic.ToString & " está dañada." & _
+            MessageBox.Show("La licencia " & strLic & " está dañada." & _
                             Chr(13) & "Solicite una nueva a Sistemas Vexalia.", "Error en licencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
         Try
-            strLicencias = "SELECT * FROM SegLicencias WHERE SegLicencias_ClaveLicencia = " & PreparaStr(strLic.ToString)
+            strLicencias = "SELECT * FROM SegLicencias WHERE SegLicencias_ClaveLicencia = " & PreparaStr(strLic)
             cmdLicencias = New SqlCommand(strLicencias, cnnBDSeg2)
             dapLicencias.SelectCommand = New SqlCommand(strLicencias, cnnBDSeg2)
             ' The table was emptied at the start of the run, so a row is found only when an
@@ -305,8 +305,8 @@ Public Class Form1
 
     Private Sub Grabar_LicenciaSS()
         If bolExisteLicencia Then
-            strLicencias = "UPDATE SegLicencias SET SegLicencias_NombreFiscal = " & PreparaStr(strEmp.ToString) _
-                           & " ,SegLicencias_Codigo = " & PreparaStr(strCod.ToString) & " WHERE SegLicencias_ClaveLicencia = " & PreparaStr(strLic.ToString)
+            strLicencias = "UPDATE SegLicencias SET SegLicencias_NombreFiscal = " & PreparaStr(strEmp) _
+                           & " ,SegLicencias_Codigo = " & PreparaStr(strCod) & " WHERE SegLicencias_ClaveLicencia = " & PreparaStr(strLic)
 
             dapLicencias.UpdateCommand = New SqlCommand(strLicencias, cnnBDSeg)
             strDatos = strLicencias
@@ -314,8 +314,8 @@ Public Class Form1
         Else
             ' The INSERT has no column list, so it depends on the table's column order: key, name,
             ' code, then a fourth column that gets NULL.
-            strLicencias = "INSERT INTO SegLicencias VALUES (" & PreparaStr(strLic.ToString) & "," & PreparaStr(strEmp.ToString) _
-                            & "," & PreparaStr(strCod.ToString) & "," & PreparaStr("") & ")"
+            strLicencias = "INSERT INTO SegLicencias VALUES (" & PreparaStr(strLic) & "," & PreparaStr(strEmp) _
+                            & "," & PreparaStr(strCod) & "," & PreparaStr("") & ")"
 
             dapLicencias.InsertCommand = New SqlCommand(strLicencias, cnnBDSeg)
             strDatos = strLicencias
@@ -380,7 +380,7 @@ Public Class Form1
             bolError = False
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString & _
+            MessageBox.Show(ex.Message & _
                 Chr(13) & "LicPc.key.  Ejecute Licencia Pc en Servidor" & _
                 Chr(13) & "GenKey", "Acceso no autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             bolError = True
@@ -482,7 +482,7 @@ Public Class Form1
                 cnnBDSeg.Open()
                 Return ""
             Catch ex As Exception
-                MessageBox.Show("No puede abrir la Base de Datos " & cnnBDSeg.Database & Chr(13) & ex.Message.ToString, "Error...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("No puede abrir la Base de Datos " & cnnBDSeg.Database & Chr(13) & ex.Message, "Error...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return ex.Message
             Finally
                 cnnBDSeg.Close()
