@@ -352,8 +352,7 @@ Public Class Form1
         Try
             objStreamReader = New StreamReader(strLicencia)
             strLinea = objStreamReader.ReadLine()
-            objDesencriptado = FuncCls.DecryptPassword(strLinea)
-            strLinea = objDesencriptado.ToString
+            strLinea = FuncCls.DecryptPassword(strLinea)
             ' The decrypted record has fixed columns: 1-6 licence key, 7-86 company name (80
             ' chars), 87-94 code (8 chars). Each field is trimmed.
             strLic = Mid(strLinea, 1, 6).Trim()
@@ -528,7 +527,6 @@ Public Class Form1
     Private strPathSsDat As String
     Private strPF As String
     Private objStreamReader As StreamReader
-    Private objDesencriptado As Object
     Private objStreamWriter As StreamWriter
     Private objEncriptado As Object
 
